@@ -74,7 +74,7 @@ Public Class FrmMain
         Next
     End Sub
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblLnk.LinkClicked
-
+        System.Diagnostics.Process.Start(lblLnk.Text)
     End Sub
 
     Private Sub btnQuit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
