@@ -74,7 +74,12 @@ Public Class FrmMain
         Next
     End Sub
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblLnk.LinkClicked
-        System.Diagnostics.Process.Start(lblLnk.Text)
+        Try
+            System.Diagnostics.Process.Start(lblLnk.Text)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono 6 on Linux finds xdg-open for an address but does not run it, so it is run here.
+            System.Diagnostics.Process.Start("xdg-open", lblLnk.Text)
+        End Try
     End Sub
 
     Private Sub btnQuit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
