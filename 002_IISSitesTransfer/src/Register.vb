@@ -5,7 +5,7 @@ Public Class Register
     ''' is judged only there.
     ''' </summary>
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        My.Computer.FileSystem.WriteAllText(Application.StartupPath + "\" + FrmMain.REG_FILE, txtCode.Text.Trim + vbCrLf, True)
+        IO.File.AppendAllText(Application.StartupPath + "\" + FrmMain.REG_FILE, txtCode.Text.Trim + vbCrLf)
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
