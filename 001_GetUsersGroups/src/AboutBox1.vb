@@ -14,6 +14,9 @@ Public Class AboutBox1
     Public Sub New()
         Me.lblTitle.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold)
         Me.lblTitle.SetBounds(12, 12, 330, 17)
+        Me.lblTitle.UseMnemonic = False
+        Me.lblVersion.UseMnemonic = False
+        Me.lblCopyright.UseMnemonic = False
         Me.lblVersion.SetBounds(12, 35, 330, 17)
         Me.lblCopyright.SetBounds(12, 58, 330, 17)
         Me.txtDescription.Multiline = True
