@@ -63,7 +63,7 @@ Public Class IISSitesTransferTests
                 Assert.Equal({"/LM/W3SVC/2/ROOT", "/LM/W3SVC/2/ROOT/images"}, Texts(main.tvSites.Nodes(1).Nodes))
                 Assert.Equal({"bob"}, Texts(main.tvFTP.Nodes))
                 Assert.Equal({"DefaultAppPool", "ShopPool"}, Texts(main.tvPools.Nodes))
-                Assert.Equal({"IUSR_SHOP", "IUSR_SHOP"}, Texts(main.tvWebUsers.Nodes))
+                Assert.Equal({"IUSR_WEB-01", "IUSR_WEB-01"}, Texts(main.tvWebUsers.Nodes))
                 Assert.Equal({"WebEditors", "Support"}, Texts(main.tvXmlGroups.Nodes))
                 Assert.Equal({"helpdesk", "Support/NoSuchGroup", "UserFlags: 513/PasswordExpired: 1/PasswordAge: 42", "Answers the phone"},
                              main.lvXmlUsers.Items(1).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
@@ -159,8 +159,8 @@ Public Class IISSitesTransferTests
                 Parse(main, ui)
                 CreateObjects(main, ui)
                 Assert.Contains("POOLS: Exists - DefaultAppPool", main.rtbLog.Text)
-                Assert.Contains("WEB SITE: AnonymousUserName - IUSR_SHOP - created.", main.rtbLog.Text)
-                Assert.Contains("WEB SITE: AnonymousUserName - IUSR_SHOP - password changed", main.rtbLog.Text)
+                Assert.Contains("WEB SITE: AnonymousUserName - IUSR_WEB-01 - created.", main.rtbLog.Text)
+                Assert.Contains("WEB SITE: AnonymousUserName - IUSR_WEB-01 - password changed", main.rtbLog.Text)
                 Assert.DoesNotContain("FTP FOLDER", main.rtbLog.Text)
                 Assert.DoesNotContain("USER FOR FTP", main.rtbLog.Text)
                 Assert.DoesNotContain("WEB USER", main.rtbLog.Text)
@@ -174,8 +174,8 @@ Public Class IISSitesTransferTests
                      {"Path", "AccessRead", "AccessScript", "AccessWrite", "AuthAnonymous", "AuthNTLM", "AuthBasic", "DefaultDoc", "EnableDefaultDoc", "AppPoolId"}.Select(Function(p) Machine.Prop("W3SVC/1/ROOT", p)))
         Assert.Equal("ShopPool", Machine.Prop("W3SVC/2/ROOT", "AppPoolId"))
         ' The anonymous account has the very password written for the last site that names it.
-        Assert.Equal(Machine.Prop("W3SVC/3/ROOT", "AnonymousUserPass"), Machine.Prop("IUSR_SHOP", "Password"))
-        Assert.Equal("Anonymous web user account", Machine.Prop("IUSR_SHOP", "Description"))
+        Assert.Equal(Machine.Prop("W3SVC/3/ROOT", "AnonymousUserPass"), Machine.Prop("IUSR_WEB-01", "Password"))
+        Assert.Equal("Anonymous web user account", Machine.Prop("IUSR_WEB-01", "Description"))
         ' The other checked vdirs become applications under ROOT; a pool that is gone becomes DefaultAppPool.
         Assert.Equal({"c:\inetpub\shop-images", "2", "/LM/W3SVC/2/ROOT/images", "DefaultAppPool"},
                      {"Path", "AppIsolated", "AppRoot", "AppPoolId"}.Select(Function(p) Machine.Prop("W3SVC/2/ROOT/images", p)))
@@ -237,7 +237,7 @@ Public Class IISSitesTransferTests
                 Parse(main, ui)
                 CreateObjects(main, ui, UsersOnly)
                 For Each line As String In {"GROUPS: Exists - WebEditors", "GROUPS: Create - Support", "USERS: Exists - webmaster", "USERS: Create - helpdesk",
-                                            "USERS: Append to - Support", "--- ERROR USERS: Append to group - NoSuchGroup", "--- ERROR USERS - broken"}
+                                            "USERS: Append to - Support", "--- ERROR USERS: Append to group - NoSuchGroup", "USERS: Create - kiosk", "--- ERROR USERS - broken"}
                     Assert.Contains(line, main.rtbLog.Text)
                 Next
             End Sub)

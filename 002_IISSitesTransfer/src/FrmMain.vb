@@ -420,7 +420,7 @@ EndParse:
                                 ' Created pool
                                 oObj.Put_()
                             Catch ex As Exception
-                                ' nema akcije
+                                rtbLog.AppendText("--- ERROR POOLS: Create - " + tvPools.Nodes(iIter).Text + " " + ex.Message + vbCrLf)
                             End Try
 
 
@@ -641,8 +641,6 @@ EndParse:
 
                 End If
             End If
-            ' At most nodes 0 to 10 are examined.
-            If I = 10 Then Exit Sub
         Next
     End Sub
 
@@ -732,8 +730,8 @@ EndParse:
     Public Sub CreateUserForAnonym(ByVal s As String, ByVal p As String)
         If s = "" Then Exit Sub
 
-        ' remove "\" for .\ characters 
-        s = s.Replace("\", "").Replace("-", "")
+        ' drop a ".\" or machine prefix: the account is the name after the last "\"
+        s = s.Substring(s.LastIndexOf("\") + 1)
         Dim AD As New DirectoryServices.DirectoryEntry("WinNT://" & _
            Environment.MachineName & ",computer")
         Dim NewUser As DirectoryServices.DirectoryEntry
@@ -945,8 +943,8 @@ EndParse:
                         Dim sVDir As String
                         sVDir = itemSite.Location.Trim.Substring(itemSite.Location.Trim.LastIndexOf("/"))
 
-                        ' A one-character name such as "/x" has length 2 and is skipped.
-                        If sVDir.Length > 2 Then
+                        ' A name such as "/x" has length 2 and is kept; a bare "/" is skipped.
+                        If sVDir.Length > 1 Then
 
                             ' Remove "/"
                             sVDir = sVDir.Substring(1)
@@ -1223,10 +1221,10 @@ EndParse:
                             ' description. This holds only if those elements appear in that order
                             ' in the file. A missing element shifts the indexes or throws, and the
                             ' user is then not created. Properties has the form "A:1/B:2", giving
-                            ' Put("A", 1) and Put("B", 2). Every piece needs "name:integer". Any
-                            ' other piece, including an empty Properties text, throws before the
-                            ' first commit, so no account is made.
-                            arrProp = lvItem.SubItems(2).Text.Split("/")
+                            ' Put("A", 1) and Put("B", 2). Empty pieces, and so an empty Properties
+                            ' text, are skipped. Every other piece needs "name:integer"; any other
+                            ' piece throws before the first commit, so no account is made.
+                            arrProp = lvItem.SubItems(2).Text.Split(New Char() {"/"c}, StringSplitOptions.RemoveEmptyEntries)
 
                             Dim NewUser As DirectoryServices.DirectoryEntry = AD.Children.Add(lvItem.Text, "user")
 
@@ -1298,10 +1296,10 @@ EndParse:
             ' 3. Create the FileSystemAccessRule object.
             Dim nt As New System.Security.Principal.NTAccount(sUser)
 
-            ' ObjectInherit with no ContainerInherit applies the rule to the folder and its files,
-            ' not to subfolders. Every failure is swallowed, including an empty or unknown account
+            ' ObjectInherit and ContainerInherit apply the rule to the folder, its files and its
+            ' subfolders. Every failure is swallowed, including an empty or unknown account
             ' name. A folder that does not exist is skipped.
-            Dim fsar As New System.Security.AccessControl.FileSystemAccessRule(nt, IIf(bFull, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.FileSystemRights.ReadAndExecute), System.Security.AccessControl.InheritanceFlags.ObjectInherit, _
+            Dim fsar As New System.Security.AccessControl.FileSystemAccessRule(nt, IIf(bFull, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.FileSystemRights.ReadAndExecute), System.Security.AccessControl.InheritanceFlags.ObjectInherit Or System.Security.AccessControl.InheritanceFlags.ContainerInherit, _
                        System.Security.AccessControl.PropagationFlags.None, _
                        System.Security.AccessControl.AccessControlType.Allow)
 
