@@ -8,6 +8,7 @@ Namespace System.DirectoryServices
     ''' Put and SetPassword wait for CommitChanges; a group's Add stores the member at once.
     ''' </summary>
     Public Class DirectoryEntry
+        Inherits ComponentModel.Component ' so Dispose, as on Windows; it holds no handle here
         Private ReadOnly sName As String
         Private ReadOnly sClass As String
         Private ReadOnly Pending As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)

@@ -50,6 +50,7 @@ Public Class FrmMain
                     For Each sGroup In sGroups          ' show the group name
                         sDir = New DirectoryEntry(sGroup)
                         sMember = sMember & sDir.Name & "/"
+                        sDir.Dispose()
                     Next
                     ' Drops the trailing separator, so "Users/Guests/" becomes "Users/Guests". A
                     ' user with no groups keeps an empty string.
