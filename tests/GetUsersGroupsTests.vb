@@ -86,7 +86,7 @@ Public Class GetUsersGroupsTests
     Public Sub LinkLabel_HandsItsAddressToTheOpener()
         ' The opener is a script of the test's own, found first on PATH as xdg-open.
         Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
-        IO.File.WriteAllText(folder & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$1"" > """ & folder & "/opened""" & vbLf)
+        IO.File.WriteAllText(folder & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$1"" > """ & folder & "/opening"" && mv """ & folder & "/opening"" """ & folder & "/opened""" & vbLf)
         Process.Start("chmod", "+x " & folder & "/xdg-open").WaitForExit()
         Dim path As String = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", folder & ":" & path)
