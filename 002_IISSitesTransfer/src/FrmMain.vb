@@ -271,7 +271,7 @@ Public Class FrmMain
         Iter1 = Nav1.Select("//ug:group", NsRes1)
         While Iter1.MoveNext
             ' Value is the text of the element and all its descendants; empty ones are dropped.
-            If Not Iter1.Current.Value.ToString = "" Then
+            If Not Iter1.Current.Value = "" Then
                 Node2 = tvXmlGroups.Nodes.Add(Iter1.Current.Value)
                 Node2.Checked = True
             End If
@@ -281,7 +281,7 @@ Public Class FrmMain
         Dim ChIter1 As XPath.XPathNodeIterator
         Iter1 = Nav1.Select("//ug:user", NsRes1)
         While Iter1.MoveNext
-            If Not Iter1.Current.Value.ToString = "" Then
+            If Not Iter1.Current.Value = "" Then
                 lvItem = lvXmlUsers.Items.Add("")
                 lvItem.Checked = True
                 ' Children include text nodes; only the four named elements are used. Subitems are
@@ -515,7 +515,7 @@ EndParse:
             If sMemberOf <> "" Then
                 If GroupExists(sMemberOf) Then
                     NewGroup = AD.Children.Find(sMemberOf, "group")
-                    NewGroup.Invoke("Add", New Object() {NewUser.Path.ToString()})
+                    NewGroup.Invoke("Add", New Object() {NewUser.Path})
 
                 Else
                     rtbLog.AppendText("--- ERROR USER FOR FTP: Group [" + sMemberOf + "] not exists." + vbCrLf)
@@ -629,7 +629,7 @@ EndParse:
                         If GField <> "" Then
                             If GroupExists(GField) Then
                                 NewGroup = AD.Children.Find(GField, "group")
-                                NewGroup.Invoke("Add", New Object() {NewUser.Path.ToString()})
+                                NewGroup.Invoke("Add", New Object() {NewUser.Path})
                             Else
                                 rtbLog.AppendText("--- ERROR WEB USER: Group [" + GField + "] not exists." + vbCrLf)
                             End If
@@ -840,7 +840,7 @@ EndParse:
 
         Catch ex As Exception
             rtbLog.AppendText("-- ERROR SITE: Create - " & _
-                 oItem.Text & vbCrLf & ex.Message.ToString() & vbCrLf)
+                 oItem.Text & vbCrLf & ex.Message & vbCrLf)
             Exit Sub
         End Try
 
@@ -899,13 +899,13 @@ EndParse:
                 iPass = RandomPassword()
 
                 oVDir.AnonymousUserName() = itemNode.AnonymousUserName
-                oVDir.AnonymousUserPass = iPass.ToString
+                oVDir.AnonymousUserPass = iPass
 
                 If Not UserExists(itemNode.AnonymousUserName) Then
-                    CreateUserForAnonym(itemNode.AnonymousUserName, iPass.ToString)
+                    CreateUserForAnonym(itemNode.AnonymousUserName, iPass)
                     rtbLog.AppendText("WEB SITE: AnonymousUserName - " + itemNode.AnonymousUserName + " - created." + vbCrLf)
                 Else
-                    UserChangePassword(itemNode.AnonymousUserName, iPass.ToString)
+                    UserChangePassword(itemNode.AnonymousUserName, iPass)
                     rtbLog.AppendText("WEB SITE: AnonymousUserName - " + itemNode.AnonymousUserName + " - password changed" + vbCrLf)
                 End If
             End If
@@ -1008,7 +1008,7 @@ EndParse:
                                 oVDir.SetInfo()
 
                             Catch ex As Exception
-                                rtbLog.AppendText("error (1) - " + oItem.Text + vbCrLf + ex.Message.ToString + vbCrLf)
+                                rtbLog.AppendText("error (1) - " + oItem.Text + vbCrLf + ex.Message + vbCrLf)
                             End Try
                         End If
 
@@ -1016,7 +1016,7 @@ EndParse:
                 End If
             Next
         Catch ex As Exception
-            rtbLog.AppendText("error (2) - " + oItem.Text + vbCrLf + ex.Message.ToString + vbCrLf)
+            rtbLog.AppendText("error (2) - " + oItem.Text + vbCrLf + ex.Message + vbCrLf)
             Exit Sub
         End Try
 
@@ -1229,7 +1229,7 @@ EndParse:
                             Dim NewUser As DirectoryServices.DirectoryEntry = AD.Children.Add(lvItem.Text, "user")
 
                             ' set new user password
-                            NewUser.Invoke("SetPassword", New Object() {iPass.ToString})
+                            NewUser.Invoke("SetPassword", New Object() {iPass})
 
                             ' set the user's description
                             NewUser.Invoke("Put", New Object() {"Description", lvItem.SubItems(3).Text})
@@ -1259,7 +1259,7 @@ EndParse:
                                         Dim NewGroup As DirectoryServices.DirectoryEntry = _
                                           AD.Children.Find(arrMem(iProp).ToString.Trim, "group")
                                         If NewGroup.Name <> "" Then NewGroup.Invoke _
-                                            ("Add", New Object() {NewUser.Path.ToString()})
+                                            ("Add", New Object() {NewUser.Path})
                                         rtbLog.AppendText("USERS: Append to - " + arrMem(iProp).ToString.Trim + vbCrLf)
                                     Catch ex As Exception
                                         rtbLog.AppendText("--- ERROR USERS: Append to group - " + arrMem(iProp).ToString.Trim + vbCrLf)
