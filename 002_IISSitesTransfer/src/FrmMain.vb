@@ -120,9 +120,9 @@ Public Class FrmMain
 
         'Parse websites
         Iter1 = Nav1.Select("//iis:IIsWebServer[@*]", NsRes1)
-        Dim itm1 As ItemWebDir
-        Dim itm2 As ItemFtpLogin
-        Dim itm3 As ItemPool
+        Dim itemDir As ItemWebDir
+        Dim itemFtp As ItemFtpLogin
+        Dim itemPool As ItemPool
 
         Dim sLoc As String
         Dim item As ItemWebServer
@@ -180,18 +180,18 @@ Public Class FrmMain
                 If sLoc.ToLower.IndexOf(item.Location.ToLower + "/root") >= 0 Then
                     Node2 = tvSites.Nodes(I).Nodes.Add(sLoc)
                     Node2.Checked = True
-                    itm1 = New ItemWebDir
-                    itm1.AccessFlags = Iter2.Current.GetAttribute("AccessFlags", String.Empty)
-                    itm1.AppFriendlyName = Iter2.Current.GetAttribute("AppFriendlyName", String.Empty)
-                    itm1.AppIsolated = Iter2.Current.GetAttribute("AppIsolated", String.Empty)
-                    itm1.AppPoolId = Iter2.Current.GetAttribute("AppPoolId", String.Empty)
-                    itm1.AppRoot = Iter2.Current.GetAttribute("AppRoot", String.Empty)
-                    itm1.AuthFlags = Iter2.Current.GetAttribute("AuthFlags", String.Empty)
-                    itm1.HttpCustomHeaders = Iter2.Current.GetAttribute("HttpCustomHeaders", String.Empty)
-                    itm1.DefaultDoc = Iter2.Current.GetAttribute("DefaultDoc", String.Empty)
-                    itm1.Location = sLoc
-                    itm1.Path = Iter2.Current.GetAttribute("Path", String.Empty)
-                    Node2.Tag = itm1
+                    itemDir = New ItemWebDir
+                    itemDir.AccessFlags = Iter2.Current.GetAttribute("AccessFlags", String.Empty)
+                    itemDir.AppFriendlyName = Iter2.Current.GetAttribute("AppFriendlyName", String.Empty)
+                    itemDir.AppIsolated = Iter2.Current.GetAttribute("AppIsolated", String.Empty)
+                    itemDir.AppPoolId = Iter2.Current.GetAttribute("AppPoolId", String.Empty)
+                    itemDir.AppRoot = Iter2.Current.GetAttribute("AppRoot", String.Empty)
+                    itemDir.AuthFlags = Iter2.Current.GetAttribute("AuthFlags", String.Empty)
+                    itemDir.HttpCustomHeaders = Iter2.Current.GetAttribute("HttpCustomHeaders", String.Empty)
+                    itemDir.DefaultDoc = Iter2.Current.GetAttribute("DefaultDoc", String.Empty)
+                    itemDir.Location = sLoc
+                    itemDir.Path = Iter2.Current.GetAttribute("Path", String.Empty)
+                    Node2.Tag = itemDir
 
                 End If
             Next
@@ -212,12 +212,12 @@ Public Class FrmMain
             sLoc = sLoc.Substring("/LM/MSFTPSVC/1/ROOT/".Length - 1)
             If Not sLoc.Equals(String.Empty) AndAlso sLoc <> "/" Then
                 Node2 = tvFTP.Nodes.Add(sLoc.Substring(1))
-                itm2 = New ItemFtpLogin
-                itm2.Path = Iter1.Current.GetAttribute("Path", String.Empty)
-                itm2.AccessFlag = Iter1.Current.GetAttribute("AccessFlags", String.Empty)
-                itm2.Location = Iter1.Current.GetAttribute("Location", String.Empty)
-                itm2.Username = Iter1.Current.GetAttribute("Username", String.Empty)
-                Node2.Tag = itm2
+                itemFtp = New ItemFtpLogin
+                itemFtp.Path = Iter1.Current.GetAttribute("Path", String.Empty)
+                itemFtp.AccessFlag = Iter1.Current.GetAttribute("AccessFlags", String.Empty)
+                itemFtp.Location = Iter1.Current.GetAttribute("Location", String.Empty)
+                itemFtp.Username = Iter1.Current.GetAttribute("Username", String.Empty)
+                Node2.Tag = itemFtp
                 Node2.Checked = True
             End If
         End While
@@ -235,13 +235,13 @@ Public Class FrmMain
             sLoc = sLoc.Substring("/LM/W3SVC/AppPools/".Length - 1)
             If Not sLoc.Equals(String.Empty) AndAlso sLoc <> "/" Then
                 Node2 = tvPools.Nodes.Add(sLoc.Substring(1))
-                itm3 = New ItemPool
-                itm3.Location = Iter1.Current.GetAttribute("Location", String.Empty)
-                itm3.AppPoolIdentityType = Iter1.Current.GetAttribute("AppPoolIdentityType", String.Empty)
-                itm3.IdleTimeout = Iter1.Current.GetAttribute("IdleTimeout", String.Empty)
-                itm3.PeriodicRestartSchedule = Iter1.Current.GetAttribute("PeriodicRestartSchedule", String.Empty)
-                itm3.PeriodicRestartTime = Iter1.Current.GetAttribute("PeriodicRestartTime", String.Empty)
-                Node2.Tag = itm3
+                itemPool = New ItemPool
+                itemPool.Location = Iter1.Current.GetAttribute("Location", String.Empty)
+                itemPool.AppPoolIdentityType = Iter1.Current.GetAttribute("AppPoolIdentityType", String.Empty)
+                itemPool.IdleTimeout = Iter1.Current.GetAttribute("IdleTimeout", String.Empty)
+                itemPool.PeriodicRestartSchedule = Iter1.Current.GetAttribute("PeriodicRestartSchedule", String.Empty)
+                itemPool.PeriodicRestartTime = Iter1.Current.GetAttribute("PeriodicRestartTime", String.Empty)
+                Node2.Tag = itemPool
                 Node2.Checked = True
             End If
         End While
@@ -460,11 +460,11 @@ EndParse:
     Public Function GroupExists(ByVal sGroup As String) As Boolean
         Dim AD As New DirectoryServices.DirectoryEntry("WinNT://" & _
             Environment.MachineName & ",computer")
-        Dim NewUser As DirectoryServices.DirectoryEntry
+        Dim NewGroup As DirectoryServices.DirectoryEntry
         GroupExists = False
         Try
-            NewUser = AD.Children.Find(sGroup, "group")
-            If Not NewUser Is Nothing Then GroupExists = True
+            NewGroup = AD.Children.Find(sGroup, "group")
+            If Not NewGroup Is Nothing Then GroupExists = True
         Catch ex As Exception
             GroupExists = False
         End Try
@@ -848,7 +848,7 @@ EndParse:
         Dim sKey As String
         Dim oVDir As Object
         Dim itemSite As ItemWebDir
-        Dim oRes As Object, iDummy As Integer
+        Dim oRes As Object, iVDir As Integer
         Try
 
             oPath = CreateObject("WbemScripting.SWbemObjectPath")
@@ -895,17 +895,17 @@ EndParse:
             ' two match. If creating or changing the account throws, control jumps to "error (2)":
             ' the vdir is not saved and the site is not started.
             If itemNode.AnonymousUserName <> "" Then
-                Dim iPass As String
-                iPass = RandomPassword()
+                Dim sPass As String
+                sPass = RandomPassword()
 
                 oVDir.AnonymousUserName() = itemNode.AnonymousUserName
-                oVDir.AnonymousUserPass = iPass
+                oVDir.AnonymousUserPass = sPass
 
                 If Not UserExists(itemNode.AnonymousUserName) Then
-                    CreateUserForAnonym(itemNode.AnonymousUserName, iPass)
+                    CreateUserForAnonym(itemNode.AnonymousUserName, sPass)
                     rtbLog.AppendText("WEB SITE: AnonymousUserName - " + itemNode.AnonymousUserName + " - created." + vbCrLf)
                 Else
-                    UserChangePassword(itemNode.AnonymousUserName, iPass)
+                    UserChangePassword(itemNode.AnonymousUserName, sPass)
                     rtbLog.AppendText("WEB SITE: AnonymousUserName - " + itemNode.AnonymousUserName + " - password changed" + vbCrLf)
                 End If
             End If
@@ -932,10 +932,10 @@ EndParse:
 
             ' Create the Rest
             '********************
-            For iDummy = 0 To oItem.Nodes.Count - 1
+            For iVDir = 0 To oItem.Nodes.Count - 1
                 ' The ROOT node is in this loop too and is filtered out by the "/root" test below.
-                If oItem.Nodes(iDummy).Checked Then
-                    itemSite = CType(oItem.Nodes(iDummy).Tag, ItemWebDir)
+                If oItem.Nodes(iVDir).Checked Then
+                    itemSite = CType(oItem.Nodes(iVDir).Tag, ItemWebDir)
 
                     ' Check the Location
                     '********************
@@ -1203,7 +1203,7 @@ EndParse:
         ' Users (+memberof)
         '********************
         Dim lvItem As ListViewItem
-        Dim iPass As String
+        Dim sPass As String
         For I As Integer = 0 To lvXmlUsers.Items.Count - 1
             If lvXmlUsers.Items(I).Checked Then
                 lvItem = lvXmlUsers.Items(I)
@@ -1212,7 +1212,7 @@ EndParse:
                     If Not UserExists(lvItem.Text) Then
                         Try
 
-                            iPass = RandomPassword()
+                            sPass = RandomPassword()
 
                             Dim arrProp As Array
                             Dim arrMeta, arrMem As Array
@@ -1229,7 +1229,7 @@ EndParse:
                             Dim NewUser As DirectoryServices.DirectoryEntry = AD.Children.Add(lvItem.Text, "user")
 
                             ' set new user password
-                            NewUser.Invoke("SetPassword", New Object() {iPass})
+                            NewUser.Invoke("SetPassword", New Object() {sPass})
 
                             ' set the user's description
                             NewUser.Invoke("Put", New Object() {"Description", lvItem.SubItems(3).Text})
